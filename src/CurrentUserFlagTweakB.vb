@@ -1,0 +1,32 @@
+Imports Microsoft.Win32
+
+
+Public Class CurrentUserFlagTweakB
+    Implements Interfaces.IBooleanTweaker
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr("", 2365, New Object() {})
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Return RegistryHelper.ReadVal(Registry.CurrentUser, "", "", 0, True)
+        End Get
+        Set(ByVal value As Boolean)
+            If value Then
+                RegistryHelper.WriteVal(Registry.CurrentUser, "", "", 1, Microsoft.Win32.RegistryValueKind.DWord)
+            Else
+                RegistryHelper.WriteVal(Registry.CurrentUser, "", "", 0, Microsoft.Win32.RegistryValueKind.DWord)
+            End If
+        End Set
+    End Property
+
+End Class

@@ -1,0 +1,40 @@
+Imports Microsoft.Win32
+
+
+Public Class CurrentUserFlagTweakC
+    Implements Interfaces.IBooleanTweaker
+
+    Private Const ON_CONTEXT_MENU_SHOW As String = "{EE059246-9AD2-4275-996D-C33FE7E4114F}"
+
+    Private Const EXCLUDED_APPROVED_KEY As String = _
+     "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Approved"
+
+    Private Const WHO_APPROVED_REASONS_KEY As String = _
+     "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Blocked"
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr("ON_CONTEXT_MENU_SHOW", 2352, New Object() {})
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Return RegistryHelper.ReadVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, True)
+        End Get
+        Set(ByVal value As Boolean)
+            If value Then
+                RegistryHelper.WriteVal(Registry.CurrentUser, EXCLUDED_APPROVED_KEY, ON_CONTEXT_MENU_SHOW, 1, Microsoft.Win32.RegistryValueKind.DWord)
+            Else
+                RegistryHelper.WriteVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, Microsoft.Win32.RegistryValueKind.DWord)
+            End If
+        End Set
+    End Property
+
+End Class

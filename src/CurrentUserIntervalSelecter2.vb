@@ -1,0 +1,48 @@
+Public Class CurrentUserIntervalSelecter2
+    Implements Interfaces.IIntervalSelecter
+
+#Region "Interface Impl"
+    Private ReadOnly Property Name As String Implements Interfaces.IIntervalSelecter.Name
+        Get
+            Dim stringKey As Integer = 16
+            Return Localizator.SG.Tr(Module1.a("", stringKey), 2326)
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IIntervalSelecter.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
+        Get
+            Dim stringKey As Integer = 11
+            Return Convert.ToInt32(RegistryHelper.a(Microsoft.Win32.Registry.CurrentUser, Module1.a("", stringKey), Module1.a("", stringKey), 400))
+        End Get
+        Set(ByVal Val As Integer)
+            Dim stringKey As Integer = 6
+            RegistryHelper.a(Microsoft.Win32.Registry.CurrentUser, Module1.a("", stringKey), Module1.a("", stringKey), Val, Microsoft.Win32.RegistryValueKind.String)
+        End Set
+    End Property
+
+    Private ReadOnly Property MaxVal As Integer Implements Interfaces.IIntervalSelecter.MaxVal
+        Get
+            Return 1000
+        End Get
+    End Property
+
+    Private ReadOnly Property MinVal As Integer Implements Interfaces.IIntervalSelecter.MinVal
+        Get
+            Return 0
+        End Get
+    End Property
+
+    Private ReadOnly Property [Step] As Integer Implements Interfaces.IIntervalSelecter.Step
+        Get
+            Return 100
+        End Get
+    End Property
+#End Region
+
+End Class

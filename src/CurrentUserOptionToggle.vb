@@ -1,0 +1,30 @@
+Imports Microsoft.Win32
+
+Public Class CurrentUserOptionToggle
+    Implements Interfaces.IBooleanTweaker
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr("Play sounds when showing error messages", 2353)
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Return RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", 0, True)
+        End Get
+        Set(ByVal value1 As Boolean)
+            If value1 Then
+                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", 1, RegistryValueKind.DWord)
+            Else
+                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", 0, RegistryValueKind.DWord)
+            End If
+        End Set
+    End Property
+End Class

@@ -1,0 +1,36 @@
+Imports Microsoft.Win32
+Imports Interfaces
+
+
+Public Class InvertedMachineDwordTweak
+    Implements IBooleanTweaker
+
+#Region "IBooleanTweaks interface implementation"
+    Private ReadOnly Property Name() As String Implements IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr("", 2359, New Object() {})
+        End Get
+    End Property
+
+    Private ReadOnly Property Description() As String Implements IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value() As Boolean Implements IBooleanTweaker.Value
+        Get
+            Return RegistryHelper.ReadRegistryFlag(Registry.LocalMachine, "", "", 1, False)
+        End Get
+        Set(ByVal newValue As Boolean)
+            If newValue Then
+                RegistryHelper.WriteRegistryValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
+            Else
+                RegistryHelper.WriteRegistryValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
+            End If
+        End Set
+    End Property
+
+#End Region
+
+End Class

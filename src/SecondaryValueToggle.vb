@@ -1,0 +1,30 @@
+Imports Microsoft.Win32
+
+Public Class SecondaryValueToggle
+    Inherits RegistryTweakBase
+    Implements Interfaces.IBooleanTweaker
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return a(138)
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            RegistryTweakBase.ca = Registry.CurrentUser
+            Return RegistryTweakBase.c.a(a(194), a(244))
+        End Get
+        Set(ByVal value As Boolean)
+            RegistryTweakBase.ca = Registry.CurrentUser
+            RegistryTweakBase.c.a(a(194), a(244), value)
+        End Set
+    End Property
+
+End Class

@@ -1,0 +1,33 @@
+Imports Microsoft.Win32
+Imports Interfaces
+Imports PluginTools
+Imports Localizator
+
+Public Class UserDwordTweakThree : Implements IBooleanTweaker
+#Region "Localizable"
+    Private ReadOnly Property IBooleanTweaker_Name() As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return SG.Tr("CUS_ShowHiddenFiles", 2370)
+        End Get
+    End Property
+
+    Private ReadOnly Property IBooleanTweaker_Description() As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+#End Region
+    Private Property IBooleanTweaker_Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Return RegistryHelper.GetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "Hidden", 0, True)
+        End Get
+        Set(value As Boolean)
+            If value Then
+                RegistryHelper.SetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "Hidden", 1, RegistryValueKind.DWord)
+            Else
+                RegistryHelper.SetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "Hidden", 0, RegistryValueKind.DWord)
+            End If
+        End Set
+    End Property
+
+End Class

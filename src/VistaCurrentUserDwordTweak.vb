@@ -1,0 +1,35 @@
+Imports Microsoft.Win32
+Imports Interfaces
+
+
+<VistaOnly>
+Public Class VistaCurrentUserDwordTweak
+    Inherits RegistryTweakBase
+    Implements IBooleanTweaker
+
+#Region "IBooleanTweaks interface implementation"
+    Private ReadOnly Property Name() As String Implements IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr("", 2255, New Object() {})
+        End Get
+    End Property
+
+    Private ReadOnly Property Description() As String Implements IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value() As Boolean Implements IBooleanTweaker.Value
+        Get
+            RegistryTweakBase.RootKey = Registry.CurrentUser
+            Return RegistryTweakBase.Current.ReadFlag("", "")
+        End Get
+        Set(ByVal newValue As Boolean)
+            RegistryTweakBase.RootKey = Registry.CurrentUser
+            RegistryTweakBase.Current.WriteFlag("", "", newValue)
+        End Set
+    End Property
+#End Region
+
+End Class

@@ -1,0 +1,68 @@
+Imports Microsoft.Win32
+
+Public Class ExternalCommandTweak
+    Implements Interfaces.IBooleanTweaker
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr(a(247), 2323)
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return a(244)
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Return False
+        End Get
+        Set(ByVal value As Boolean)
+            If value Then
+                RegistryHelper.b("")
+                Return
+            End If
+            RegistryHelper.b("")
+        End Set
+    End Property
+
+End Class
+
+Public Class CombinedRegistryToggle
+    Implements Interfaces.IBooleanTweaker
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr(a(206), 2280)
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Dim userEnabled As Boolean = RegistryHelper.a(Registry.CurrentUser, "", "", 0, True)
+            Dim machineEnabled As Boolean = RegistryHelper.a(Registry.LocalMachine, "", "", 0, True)
+            If userEnabled AndAlso machineEnabled Then
+                Return True
+            End If
+            Return False
+        End Get
+        Set(ByVal value As Boolean)
+            If value Then
+                RegistryHelper.a(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.a(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
+                Return
+            End If
+            RegistryHelper.a(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+            RegistryHelper.a(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
+        End Set
+    End Property
+
+End Class
