@@ -7,10 +7,10 @@ Public Class CurrentUserFlagTweakC
     Private Const ON_CONTEXT_MENU_SHOW As String = "{EE059246-9AD2-4275-996D-C33FE7E4114F}"
 
     Private Const EXCLUDED_APPROVED_KEY As String = _
-     "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Approved"
+     "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Approved"
 
     Private Const WHO_APPROVED_REASONS_KEY As String = _
-     "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Blocked"
+     "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Blocked"
 
     Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
         Get
@@ -30,7 +30,7 @@ Public Class CurrentUserFlagTweakC
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteVal(Registry.CurrentUser, EXCLUDED_APPROVED_KEY, ON_CONTEXT_MENU_SHOW, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.WriteVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 1, Microsoft.Win32.RegistryValueKind.DWord)
             Else
                 RegistryHelper.WriteVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, Microsoft.Win32.RegistryValueKind.DWord)
             End If

@@ -45,7 +45,7 @@ Public Class LocalMachineKeyChoice
         Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
             Get
                 Using reg As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
-                    Return Convert.ToInt32(reg.GetValue("RestoreFolders", "RestoreFolders")) = 0
+                    Return Convert.ToInt32(reg.GetValue("RestoreFolders")) = 0
                 End Using
             End Get
             Set(ByVal value1 As Boolean)
@@ -76,7 +76,7 @@ Public Class LocalMachineKeyChoice
         Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
             Get
                 Using reg As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
-                    Return Convert.ToInt32(reg.GetValue("RestoreShellSize", "RestoreShellSize")) = 1
+                    Return Convert.ToInt32(reg.GetValue("RestoreShellSize")) = 1
                 End Using
             End Get
             Set(ByVal value1 As Boolean)

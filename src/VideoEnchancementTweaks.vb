@@ -22,7 +22,7 @@ Imports Utils
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
             Using DISPLAY_SUPPORT As RegistryKey = Registry.LocalMachine.CreateSubKey(Engine.G)
-                Return Convert.ToBoolean(Convert.ToInt32(DISPLAY_SUPPORT.GetValue(Engine.G, Engine.G)))
+                Return Convert.ToBoolean(Convert.ToInt32(DISPLAY_SUPPORT.GetValue(Engine.G)))
             End Using
         End Get
         Set(ByVal Value As Boolean)
