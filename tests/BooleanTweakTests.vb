@@ -86,6 +86,7 @@ Public Class BooleanTweakTests
         tweak.Value = False
         Assert.Null(Registry.LocalMachine.GetValue(""))
         Assert.False(tweak.Value)
+        tweak.Value = False
     End Sub
 
 End Class
