@@ -17,13 +17,13 @@ Public Class CurrentUserOptionToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", 0, True)
+            Return String.Equals(Convert.ToString(RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No")), "Yes", StringComparison.OrdinalIgnoreCase)
         End Get
         Set(ByVal value1 As Boolean)
             If value1 Then
-                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", 1, RegistryValueKind.DWord)
+                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", "Yes", RegistryValueKind.String)
             Else
-                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", 0, RegistryValueKind.DWord)
+                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No", RegistryValueKind.String)
             End If
         End Set
     End Property

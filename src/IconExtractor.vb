@@ -15,7 +15,9 @@ Public Module IconExtractor
             Dim myModule As Reflection.Module = myAssembly.GetModules()(0)
             Dim ptrInst As IntPtr = Marshal.GetHINSTANCE(myModule)
             Dim ptrIcon As IntPtr = ExtractIcon(ptrInst, filepath, res)
-            Return Bitmap.FromHicon(ptrIcon)
+            LoadIconBitmap = Bitmap.FromHicon(ptrIcon)
+            DestroyIcon(ptrIcon.ToInt32())
+            Return LoadIconBitmap
         Catch
         End Try
         Return Nothing
@@ -45,13 +47,14 @@ Public Module IconExtractor
         Return Nothing
     End Function
 
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
     Private Structure ShellFileInfo
         Public Handle As IntPtr                    ' : Handle to the icon that represents the file
         Public IconIndex As Integer                ' : Index of the icon
         Public Attributes As Integer               ' : <<SFGAO_ flags>> for the file
-        <MarshalAs(UnmanagedType.LPStr)>
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)>
         Public DisplayName As String  ' : Display name (or path name) of the file
-        <MarshalAs(UnmanagedType.LPStr)>
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)>
         Public TypeName As String   ' : Name of the type of file
         Public Sub New(ByVal b As Boolean)
             Handle = IntPtr.Zero
@@ -121,7 +124,7 @@ Public Module IconExtractor
         Try
             Dim hsmall As Integer = 0
             Dim hLarge As Integer = 0
-            Dim NumIcons As Integer = ExtractIconEx(strPath, iconIndex, hsmall, hLarge, 1)
+            Dim NumIcons As Integer = ExtractIconEx(strPath, iconIndex, hLarge, hsmall, 1)
             If NumIcons > 0 Then
                 Dim ptrIcon As IntPtr
                 If shell32 Then
@@ -148,7 +151,9 @@ Public Module IconExtractor
 
     Public Function ConvertImageToIcon(ByVal img As Image) As Icon
         Dim tempBit = New Bitmap(img)
-        Dim ic = Icon.FromHandle(tempBit.GetHicon())
+        Dim hIcon As IntPtr = tempBit.GetHicon()
+        Dim ic = CType(Icon.FromHandle(hIcon).Clone(), Icon)
+        DestroyIcon(hIcon.ToInt32())
         tempBit.Dispose()
         Return ic
     End Function

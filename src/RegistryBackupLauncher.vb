@@ -30,7 +30,7 @@ Public Class RegistryBackupLauncher
             i += 1
             cnt = _dirName & Date.Now.Year & "." & Date.Now.Month & "." & Date.Now.Day & "." & i & "." & _bakName
         End While
-        Shell("regedit.exe /e " & cnt & "", AppWinStyle.NormalFocus, True)
+        Shell("regedit.exe /e """ & cnt & """", AppWinStyle.NormalFocus, True)
         System.Threading.Thread.Sleep(1000)
         Dim fi As New FileInfo(cnt)
         If Not fi.Exists OrElse fi.Length \ 1024 \ 1024 <= 20 Then
@@ -38,7 +38,7 @@ Public Class RegistryBackupLauncher
                 Localizator.SG.Tr("", 2244, New Object() {})
                 )
         End If
-        Process.Start("explorer.exe", "/select," & cnt)
+        Process.Start("explorer.exe", "/select,""" & cnt & """")
         ActivityLog.SavePreferencesValue(Of DateTime)(BackupValueName, DateTime.Now)
     End Sub
 

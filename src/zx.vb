@@ -12,13 +12,15 @@ Partial Public Class RegistryTweakSelector
         New AllOption()}
 
     Public Shared Function ReadBinaryState() As Byte()
-        Dim key As RegistryKey
-        key = Registry.CurrentUser.OpenSubKey("")
-        Return CType(key.GetValue(""), Byte())
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("")
+            Return CType(key.GetValue(""), Byte())
+        End Using
     End Function
 
     Public Shared Sub WriteBinaryState(ByVal data As Byte())
-        Registry.CurrentUser.OpenSubKey("", True).SetValue("", data, RegistryValueKind.Binary)
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("", True)
+            key.SetValue("", data, RegistryValueKind.Binary)
+        End Using
     End Sub
 
     Public Shared Function IsCurrentUserFlagOne() As Boolean

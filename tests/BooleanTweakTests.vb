@@ -11,7 +11,7 @@ Public Class BooleanTweakTests
         Assert.True(tweak.Value)
         tweak.Value = False
         Assert.False(tweak.Value)
-        Assert.Equal(0, Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("CrashDumpEnabled"))
+        Assert.Equal(0, Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\CrashControl").GetValue("CrashDumpEnabled"))
     End Sub
 
     <Fact>

@@ -2,7 +2,7 @@ Imports Interfaces
 Imports Microsoft.Win32
 Imports Xunit
 
-''' <summary>The tweaks whose faults were mended: each reads back what was set, and a missing value reads as 0.</summary>
+''' <summary>The tweaks whose faults were mended: each reads back what was set, in the form that Windows keeps, and a missing value reads off.</summary>
 Public Class MendedTweakTests
 
     <Fact>
@@ -22,6 +22,16 @@ Public Class MendedTweakTests
         Assert.Equal(New Boolean() {True, False}, tweak.Values.Select(Function(o) o.Value))
         tweak.Values(1).Value = True
         Assert.True(tweak.Values(1).Value)
+    End Sub
+
+    <Fact>
+    Public Sub ErrorBeepReadsAndWritesTheYesOrNoTextOfWindows()
+        Registry.CurrentUser.CreateSubKey("Control Panel\Sound").SetValue("Beep", "yes")
+        Dim tweak As IBooleanTweaker = New CurrentUserOptionToggle()
+        Assert.True(tweak.Value)
+        tweak.Value = False
+        Assert.Equal("No", Registry.CurrentUser.OpenSubKey("Control Panel\Sound").GetValue("Beep"))
+        Assert.False(tweak.Value)
     End Sub
 
     <Fact>

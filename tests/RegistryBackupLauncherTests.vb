@@ -6,7 +6,7 @@ Imports Xunit
 Public Class RegistryBackupLauncherTests
 
     Private Shared Function NewFolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & Path.DirectorySeparatorChar
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "Registry backups " & Path.GetRandomFileName()) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(folder)
         Return folder
     End Function
