@@ -15,9 +15,9 @@ Public Module IconExtractor
             Dim myModule As Reflection.Module = myAssembly.GetModules()(0)
             Dim ptrInst As IntPtr = Marshal.GetHINSTANCE(myModule)
             Dim ptrIcon As IntPtr = ExtractIcon(ptrInst, filepath, res)
-            LoadIconBitmap = Bitmap.FromHicon(ptrIcon)
+            Dim iconBitmap As Bitmap = Bitmap.FromHicon(ptrIcon)
             DestroyIcon(ptrIcon.ToInt32())
-            Return LoadIconBitmap
+            Return iconBitmap
         Catch
         End Try
         Return Nothing
