@@ -153,7 +153,10 @@ Public Module IconExtractor
         Dim tempBit = New Bitmap(img)
         Dim hIcon As IntPtr = tempBit.GetHicon()
         Dim ic = CType(Icon.FromHandle(hIcon).Clone(), Icon)
-        DestroyIcon(hIcon.ToInt32())
+        Try
+            DestroyIcon(hIcon.ToInt32())
+        Catch ex As TypeLoadException ' no user32.dll to release the handle with, as under Mono
+        End Try
         tempBit.Dispose()
         Return ic
     End Function
