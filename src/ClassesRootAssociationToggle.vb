@@ -17,13 +17,13 @@ Public Class ClassesRootAssociationToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return "regeditfile" = Convert.ToString(RegistryHelper.a(Registry.ClassesRoot, ".reg", "", 0))
+            Return "regeditfile" = Convert.ToString(RegistryHelper.GetValue(Registry.ClassesRoot, ".reg", "", 0))
         End Get
         Set(ByVal value1 As Boolean)
             If value1 Then
-                RegistryHelper.a(Registry.ClassesRoot, ".reg", "", "regeditfile", RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.ClassesRoot, ".reg", "", "regeditfile", RegistryValueKind.String)
             Else
-                RegistryHelper.a(Registry.ClassesRoot, ".reg")
+                RegistryHelper.DeleteKey(Registry.ClassesRoot, ".reg")
             End If
         End Set
     End Property

@@ -18,11 +18,11 @@ Public Class ClassesRootKeyTweak
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return "" = Convert.ToString(RegistryHelper.ReadVal(Registry.ClassesRoot, "", "", 0))
+            Return "" = Convert.ToString(RegistryHelper.GetValue(Registry.ClassesRoot, "", "", 0))
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteVal(Registry.ClassesRoot, "", "", "", Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.ClassesRoot, "", "", "", RegistryValueKind.String)
             Else
                 RegistryHelper.DeleteKey(Registry.ClassesRoot, "")
             End If

@@ -20,8 +20,8 @@ Public Class ClassesRootShellTweaker
         Get
             Dim firstValue, secondValue As String
             Dim stringKey As Integer = 6
-            firstValue = Convert.ToString(RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Nothing))
-            secondValue = Convert.ToString(RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Nothing))
+            firstValue = Convert.ToString(RegistryHelper.GetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Nothing))
+            secondValue = Convert.ToString(RegistryHelper.GetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Nothing))
             If firstValue = Module1.a("", stringKey) Then
                 Return secondValue = Module1.a("", stringKey)
             End If
@@ -30,18 +30,18 @@ Public Class ClassesRootShellTweaker
         Set(ByVal Val As Boolean)
             Dim stringKey As Integer = 3
             If Val Then
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), "", Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), "", Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), "", Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), "", Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), "", Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey), Microsoft.Win32.RegistryValueKind.String)
                 Return
             End If
-            RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey))
-            RegistryHelper.a(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey))
+            RegistryHelper.DeleteKey(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey))
+            RegistryHelper.DeleteKey(Microsoft.Win32.Registry.ClassesRoot, Module1.a("", stringKey))
         End Set
     End Property
 #End Region

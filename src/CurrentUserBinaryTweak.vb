@@ -23,17 +23,17 @@ Public Class CurrentUserBinaryTweak
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadVal(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, 0, True)
         End Get
         Set(ByVal value As Boolean)
             Dim enable As Byte() = New Byte() {25, 0, 0, 0}
             Dim disable As Byte() = New Byte(3) {}
 
             If value Then
-                RegistryHelper.WriteVal(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, disable, Microsoft.Win32.RegistryValueKind.Binary)
-                RegistryHelper.WriteVal(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, enable, Microsoft.Win32.RegistryValueKind.Binary)
+                RegistryHelper.SetValue(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, disable, RegistryValueKind.Binary)
+                RegistryHelper.SetValue(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, enable, RegistryValueKind.Binary)
             Else
-                RegistryHelper.WriteVal(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, enable, Microsoft.Win32.RegistryValueKind.Binary)
+                RegistryHelper.SetValue(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE, enable, RegistryValueKind.Binary)
                 RegistryHelper.DeleteValue(Registry.CurrentUser, MONITOR_OFF_KEY, MONITOR_OFF_VALUE)
             End If
         End Set

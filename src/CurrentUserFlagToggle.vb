@@ -17,13 +17,13 @@ Public Class CurrentUserFlagToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 0, True)
         End Get
         Set(ByVal value1 As Boolean)
             If value1 Then
-                RegistryHelper.a(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

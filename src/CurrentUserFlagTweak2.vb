@@ -21,13 +21,13 @@ Public Class CurrentUserFlagTweak2
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadVal(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteVal(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteVal(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -26,13 +26,13 @@ Public Class CurrentUserFlagTweakC
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteVal(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

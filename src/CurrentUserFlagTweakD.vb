@@ -18,13 +18,13 @@ Public Class CurrentUserFlagTweakD
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadVal(Registry.CurrentUser, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteVal(Registry.CurrentUser, "", "", 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteVal(Registry.CurrentUser, "", "", 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -24,12 +24,12 @@ Public Class CurrentUserIntervalSelecter
 
     Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
-            Dim v As Object = RegistryHelper.ReadVal(Registry.CurrentUser, EXPLORER_VISUAL_STYLES_KEY, HUNG_APP_TIMEOUT, MIN_VAL + 3000)
+            Dim v As Object = RegistryHelper.GetValue(Registry.CurrentUser, EXPLORER_VISUAL_STYLES_KEY, HUNG_APP_TIMEOUT, MIN_VAL + 3000)
 
             Return Convert.ToInt32(v)
         End Get
         Set(ByVal value As Integer)
-            RegistryHelper.WriteVal(Registry.CurrentUser, EXPLORER_VISUAL_STYLES_KEY, HUNG_APP_TIMEOUT, value, Microsoft.Win32.RegistryValueKind.String)
+            RegistryHelper.SetValue(Registry.CurrentUser, EXPLORER_VISUAL_STYLES_KEY, HUNG_APP_TIMEOUT, value, RegistryValueKind.String)
         End Set
     End Property
 

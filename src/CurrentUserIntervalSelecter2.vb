@@ -18,11 +18,11 @@ Public Class CurrentUserIntervalSelecter2
     Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
             Dim stringKey As Integer = 11
-            Return Convert.ToInt32(RegistryHelper.a(Microsoft.Win32.Registry.CurrentUser, Module1.a("", stringKey), Module1.a("", stringKey), 400))
+            Return Convert.ToInt32(RegistryHelper.GetValue(Microsoft.Win32.Registry.CurrentUser, Module1.a("", stringKey), Module1.a("", stringKey), 400))
         End Get
         Set(ByVal Val As Integer)
             Dim stringKey As Integer = 6
-            RegistryHelper.a(Microsoft.Win32.Registry.CurrentUser, Module1.a("", stringKey), Module1.a("", stringKey), Val, Microsoft.Win32.RegistryValueKind.String)
+            RegistryHelper.SetValue(Microsoft.Win32.Registry.CurrentUser, Module1.a("", stringKey), Module1.a("", stringKey), Val, Microsoft.Win32.RegistryValueKind.String)
         End Set
     End Property
 

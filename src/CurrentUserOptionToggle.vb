@@ -17,13 +17,13 @@ Public Class CurrentUserOptionToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return String.Equals(Convert.ToString(RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No")), "Yes", StringComparison.OrdinalIgnoreCase)
+            Return String.Equals(Convert.ToString(RegistryHelper.GetValue(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No")), "Yes", StringComparison.OrdinalIgnoreCase)
         End Get
         Set(ByVal value1 As Boolean)
             If value1 Then
-                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", "Yes", RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.CurrentUser, "Control Panel\Sound", "Beep", "Yes", RegistryValueKind.String)
             Else
-                RegistryHelper.a(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No", RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No", RegistryValueKind.String)
             End If
         End Set
     End Property

@@ -17,7 +17,7 @@ Public Class CurrentUserStateTweak
 
     Private Property Value() As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Dim state As Integer = Convert.ToInt32(RegistryHelper.a(Registry.CurrentUser, "", "", 0))
+            Dim state As Integer = Convert.ToInt32(RegistryHelper.GetValue(Registry.CurrentUser, "", "", 0))
             Select Case state
                 Case 4 : Return True
                 Case 0 : Return False
@@ -26,9 +26,9 @@ Public Class CurrentUserStateTweak
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.CurrentUser, "", "", 4, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 4, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

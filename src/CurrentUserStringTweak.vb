@@ -20,14 +20,14 @@ Public Class CurrentUserStringTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Dim current As String = TryCast(RegistryHelper.ReadRegistryValue(Registry.CurrentUser, "", "", Nothing), String)
+            Dim current As String = TryCast(RegistryHelper.GetValue(Registry.CurrentUser, "", "", Nothing), String)
             Return String.Equals(current, "")
         End Get
         Set(ByVal newValue As Boolean)
             If newValue Then
-                RegistryHelper.WriteRegistryValue(Registry.CurrentUser, "", "", "", RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", "", RegistryValueKind.String)
             Else
-                RegistryHelper.DeleteRegistryValue(Registry.CurrentUser, "", "")
+                RegistryHelper.DeleteValue(Registry.CurrentUser, "", "")
             End If
         End Set
     End Property

@@ -17,13 +17,13 @@ Public Class CurrentUserToggleB
 
     Private Property Value() As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.CurrentUser, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

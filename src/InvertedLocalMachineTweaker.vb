@@ -18,15 +18,15 @@ Public Class InvertedLocalMachineTweaker
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
             Dim stringKey As Integer = 3
-            Return RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 0, False)
+            Return RegistryHelper.ReadFlag(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 0, False)
         End Get
         Set(ByVal Val As Boolean)
             Dim stringKey As Integer = 3
             If Val Then
-                RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 0, Microsoft.Win32.RegistryValueKind.DWord)
                 Return
             End If
-            RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 1, Microsoft.Win32.RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 1, Microsoft.Win32.RegistryValueKind.DWord)
         End Set
     End Property
 #End Region

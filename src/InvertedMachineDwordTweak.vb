@@ -20,13 +20,13 @@ Public Class InvertedMachineDwordTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadRegistryFlag(Registry.LocalMachine, "", "", 1, False)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, "", "", 1, False)
         End Get
         Set(ByVal newValue As Boolean)
             If newValue Then
-                RegistryHelper.WriteRegistryValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteRegistryValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -24,11 +24,11 @@ Public Class LocalMachineFlagTweak2
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 1, Microsoft.Win32.RegistryValueKind.DWord)
-                RegistryHelper.WriteValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 1, Microsoft.Win32.RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 0, Microsoft.Win32.RegistryValueKind.DWord)
-                RegistryHelper.WriteValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.DecryptString("", 3), Module1.DecryptString("", 3), 0, Microsoft.Win32.RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -25,7 +25,7 @@ Public Class LocalMachineFlagTweak3
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Dim access As Integer = Convert.ToInt32(RegistryHelper.ReadVal(Registry.LocalMachine, EXPLORER_THUMBNAILS_KEY, EXPLORER_THUMBNAILS_VALUE, 0))
+            Dim access As Integer = Convert.ToInt32(RegistryHelper.GetValue(Registry.LocalMachine, EXPLORER_THUMBNAILS_KEY, EXPLORER_THUMBNAILS_VALUE, 0))
 
             Select Case access
                 Case EXPLORER_THUMBNAILS_DISABLE
@@ -38,9 +38,9 @@ Public Class LocalMachineFlagTweak3
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteVal(Registry.LocalMachine, EXPLORER_THUMBNAILS_KEY, EXPLORER_THUMBNAILS_VALUE, EXPLORER_THUMBNAILS_DISABLE, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, EXPLORER_THUMBNAILS_KEY, EXPLORER_THUMBNAILS_VALUE, EXPLORER_THUMBNAILS_DISABLE, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteVal(Registry.LocalMachine, EXPLORER_THUMBNAILS_KEY, EXPLORER_THUMBNAILS_VALUE, EXPLORER_THUMBNAILS_ENABLE, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, EXPLORER_THUMBNAILS_KEY, EXPLORER_THUMBNAILS_VALUE, EXPLORER_THUMBNAILS_ENABLE, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -19,15 +19,15 @@ Public Class LocalMachineFlagTweaker
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
             Dim stringKey As Integer = 4
-            Return Convert.ToString(RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), Nothing)) = Module1.a("", stringKey)
+            Return Convert.ToString(RegistryHelper.GetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), Nothing)) = Module1.a("", stringKey)
         End Get
         Set(ByVal Val As Boolean)
             Dim stringKey As Integer = 4
             If Val Then
-                RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 1, Microsoft.Win32.RegistryValueKind.DWord)
                 Return
             End If
-            RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 3, Microsoft.Win32.RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 3, Microsoft.Win32.RegistryValueKind.DWord)
         End Set
     End Property
 #End Region

@@ -19,11 +19,11 @@ Public Class LocalMachineIntervalSelecter
     Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
             Dim stringKey As Integer = 10
-            Return Convert.ToInt32(RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 20000))
+            Return Convert.ToInt32(RegistryHelper.GetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), 20000))
         End Get
         Set(ByVal Val As Integer)
             Dim stringKey As Integer = 8
-            RegistryHelper.a(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), Val, Microsoft.Win32.RegistryValueKind.String)
+            RegistryHelper.SetValue(Microsoft.Win32.Registry.LocalMachine, Module1.a("", stringKey), Module1.a("", stringKey), Val, Microsoft.Win32.RegistryValueKind.String)
         End Set
     End Property
 

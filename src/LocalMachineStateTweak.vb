@@ -17,7 +17,7 @@ Public Class LocalMachineStateTweak
 
     Private Property Value() As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Dim state As Integer = Convert.ToInt32(RegistryHelper.a(Registry.LocalMachine, "", "", 0))
+            Dim state As Integer = Convert.ToInt32(RegistryHelper.GetValue(Registry.LocalMachine, "", "", 0))
             Select Case state
                 Case 4 : Return True
                 Case 2 : Return False
@@ -26,9 +26,9 @@ Public Class LocalMachineStateTweak
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.LocalMachine, "", "", 4, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 4, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.LocalMachine, "", "", 2, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 2, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -17,13 +17,13 @@ Public Class LocalMachineToggleAlt
 
     Private Property Value() As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.LocalMachine, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

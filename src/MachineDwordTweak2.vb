@@ -19,17 +19,17 @@ Public Class MachineDwordTweak2
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadRegistryFlag(Registry.LocalMachine, "Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "AllowAutoComplete", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, "Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "AllowAutoComplete", 0, True)
         End Get
         Set(ByVal newValue As Boolean)
             If newValue Then
 
-                RegistryHelper.WriteRegistryValue _
+                RegistryHelper.SetValue _
                     (Registry.LocalMachine, "Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "AllowAutoComplete", 1, RegistryValueKind.DWord)
 
             Else
 
-                RegistryHelper.WriteRegistryValue _
+                RegistryHelper.SetValue _
                     (Registry.LocalMachine, "Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "AllowAutoComplete", 0, RegistryValueKind.DWord)
             End If
         End Set

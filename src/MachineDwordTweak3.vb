@@ -24,9 +24,9 @@ Public Class MachineDwordTweak3
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteValue(Registry.LocalMachine, Module1.DecryptString("", 17), Module1.DecryptString("", 17), 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, Module1.DecryptString("", 17), Module1.DecryptString("", 17), 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteValue(Registry.LocalMachine, Module1.DecryptString("", 17), Module1.DecryptString("", 17), 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, Module1.DecryptString("", 17), Module1.DecryptString("", 17), 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Reads and writes registry values for the tweaks. Each operation is written once; the other names hand on to it.
+''' Reads and writes registry values for the tweaks.
 ''' </summary>
 Public Class RegistryHelper
 
@@ -18,26 +18,6 @@ Public Class RegistryHelper
         End If
         Return nonZero = nonZeroIsOn
     End Function
-
-    Public Shared Function a(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Integer, ByVal nonZeroIsOn As Boolean) As Boolean
-        Return ReadFlag(root, key, name, defaultValue, nonZeroIsOn)
-    End Function
-
-    Public Shared Function CompareValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Integer, ByVal nonZeroIsOn As Boolean) As Boolean
-        Return ReadFlag(root, key, name, defaultValue, nonZeroIsOn)
-    End Function
-
-    Public Shared Function ReadVal(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Integer, ByVal nonZeroIsOn As Boolean) As Boolean
-        Return ReadFlag(root, key, name, defaultValue, nonZeroIsOn)
-    End Function
-
-    Public Shared Function ReadRegistryFlag(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Integer, ByVal nonZeroIsOn As Boolean) As Boolean
-        Return ReadFlag(root, key, name, defaultValue, nonZeroIsOn)
-    End Function
-
-    Public Shared Function GetDwordValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Integer, ByVal nonZeroIsOn As Boolean) As Boolean
-        Return ReadFlag(root, key, name, defaultValue, nonZeroIsOn)
-    End Function
 #End Region
 
 #Region "Value read"
@@ -50,18 +30,6 @@ Public Class RegistryHelper
             Return subKey.GetValue(name, defaultValue)
         End Using
     End Function
-
-    Public Shared Function a(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Object) As Object
-        Return GetValue(root, key, name, defaultValue)
-    End Function
-
-    Public Shared Function ReadVal(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Object) As Object
-        Return GetValue(root, key, name, defaultValue)
-    End Function
-
-    Public Shared Function ReadRegistryValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal defaultValue As Object) As Object
-        Return GetValue(root, key, name, defaultValue)
-    End Function
 #End Region
 
 #Region "Write"
@@ -73,26 +41,6 @@ Public Class RegistryHelper
         Using subKey As RegistryKey = root.CreateSubKey(key)
             subKey.SetValue(name, value, kind)
         End Using
-    End Sub
-
-    Public Shared Sub a(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal value As Object, ByVal kind As RegistryValueKind)
-        SetValue(root, key, name, value, kind)
-    End Sub
-
-    Public Shared Sub WriteVal(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal value As Object, ByVal kind As RegistryValueKind)
-        SetValue(root, key, name, value, kind)
-    End Sub
-
-    Public Shared Sub WriteRegistryValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal value As Object, ByVal kind As RegistryValueKind)
-        SetValue(root, key, name, value, kind)
-    End Sub
-
-    Public Shared Sub WriteValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal value As Object, ByVal kind As RegistryValueKind)
-        SetValue(root, key, name, value, kind)
-    End Sub
-
-    Public Shared Sub SetDwordValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String, ByVal value As Object, ByVal kind As RegistryValueKind)
-        SetValue(root, key, name, value, kind)
     End Sub
 
     Public Shared Sub SetDefaultValue(ByVal root As RegistryKey, ByVal key As String, ByVal text As String)
@@ -110,26 +58,14 @@ Public Class RegistryHelper
         End Using
     End Sub
 
-    Public Shared Sub DeleteRegistryValue(ByVal root As RegistryKey, ByVal key As String, ByVal name As String)
-        DeleteValue(root, key, name)
-    End Sub
-
-    Public Shared Sub b(ByVal root As RegistryKey, ByVal key As String, ByVal name As String)
-        DeleteValue(root, key, name)
-    End Sub
-
     ''' <summary>Deletes a key with its subkeys; nothing happens where it is missing.</summary>
     Public Shared Sub DeleteKey(ByVal root As RegistryKey, ByVal key As String)
         root.DeleteSubKeyTree(key, False)
     End Sub
-
-    Public Shared Sub a(ByVal root As RegistryKey, ByVal key As String)
-        DeleteKey(root, key)
-    End Sub
 #End Region
 
     ''' <summary>Runs a command line and waits for it to end.</summary>
-    Public Shared Sub b(ByVal commandLine As String)
+    Public Shared Sub RunCommand(ByVal commandLine As String)
         Shell(commandLine, AppWinStyle.Hide, True)
     End Sub
 

@@ -24,11 +24,11 @@ Public Class UserAndMachineTweak
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.WriteValue(Registry.CurrentUser, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 1, RegistryValueKind.DWord)
-                RegistryHelper.WriteValue(Registry.LocalMachine, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteValue(Registry.CurrentUser, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 0, RegistryValueKind.DWord)
-                RegistryHelper.WriteValue(Registry.LocalMachine, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, Module1.DecryptString("", 2), Module1.DecryptString("", 2), 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -22,13 +22,13 @@ Public Class UserDwordTweakFour : Implements IBooleanTweaker
 
     Private Property IBooleanTweaker_Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.GetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "TaskbarAnimations", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, REG_ExplorerAdvancedPath, "TaskbarAnimations", 0, True)
         End Get
         Set(value As Boolean)
             If value Then
-                RegistryHelper.SetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "TaskbarAnimations", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "TaskbarAnimations", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.SetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "TaskbarAnimations", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "TaskbarAnimations", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

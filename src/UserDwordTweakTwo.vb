@@ -22,13 +22,13 @@ Public Class UserDwordTweakTwo : Implements IBooleanTweaker
 
     Private Property IBooleanTweaker_Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.GetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "NoTaskGrouping", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, REG_ExplorerAdvancedPath, "NoTaskGrouping", 0, True)
         End Get
         Set(value As Boolean)
             If value Then
-                RegistryHelper.SetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "NoTaskGrouping", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "NoTaskGrouping", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.SetDwordValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "NoTaskGrouping", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, REG_ExplorerAdvancedPath, "NoTaskGrouping", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

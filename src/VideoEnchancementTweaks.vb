@@ -52,13 +52,13 @@ Public Class CurrentUserFlagTweak3
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.CurrentUser, Engine.G, Engine.G, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, Engine.G, Engine.G, 0, True)
         End Get
         Set(ByVal Value As Boolean)
             If Value Then
-                RegistryHelper.a(Registry.CurrentUser, Engine.G, Engine.G, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, Engine.G, Engine.G, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.CurrentUser, Engine.G, Engine.G, 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, Engine.G, Engine.G, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property
@@ -83,13 +83,13 @@ Public Class LocalMachineFlagTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.LocalMachine, Engine.G, Engine.G, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, Engine.G, Engine.G, 0, True)
         End Get
         Set(ByVal Value As Boolean)
             If Value Then
-                RegistryHelper.a(Registry.LocalMachine, Engine.G, Engine.G, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, Engine.G, Engine.G, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.LocalMachine, Engine.G, Engine.G, 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, Engine.G, Engine.G, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property
@@ -114,18 +114,18 @@ Public Class ClassesRootAssociationTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            If Engine.G = Convert.ToString(RegistryHelper.a(Registry.ClassesRoot, Engine.G, "", 0)) Then
-                Return Engine.G = Convert.ToString(RegistryHelper.a(Registry.ClassesRoot, Engine.G, "", 0))
+            If Engine.G = Convert.ToString(RegistryHelper.GetValue(Registry.ClassesRoot, Engine.G, "", 0)) Then
+                Return Engine.G = Convert.ToString(RegistryHelper.GetValue(Registry.ClassesRoot, Engine.G, "", 0))
             End If
             Return False
         End Get
         Set(ByVal Value As Boolean)
             If Value Then
-                RegistryHelper.a(Registry.ClassesRoot, Engine.G, "", Engine.G, Microsoft.Win32.RegistryValueKind.String)
-                RegistryHelper.a(Registry.ClassesRoot, Engine.G, "", Engine.G, Microsoft.Win32.RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.ClassesRoot, Engine.G, "", Engine.G, RegistryValueKind.String)
+                RegistryHelper.SetValue(Registry.ClassesRoot, Engine.G, "", Engine.G, RegistryValueKind.String)
             Else
-                RegistryHelper.a(Registry.ClassesRoot, Engine.G)
-                RegistryHelper.a(Registry.ClassesRoot, Engine.G)
+                RegistryHelper.DeleteKey(Registry.ClassesRoot, Engine.G)
+                RegistryHelper.DeleteKey(Registry.ClassesRoot, Engine.G)
             End If
         End Set
     End Property
@@ -150,13 +150,13 @@ Public Class CurrentUserOptionTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.CurrentUser, Engine.G, Engine.G, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, Engine.G, Engine.G, 0, True)
         End Get
         Set(ByVal Value As Boolean)
             If Value Then
-                RegistryHelper.a(Registry.CurrentUser, Engine.G, Engine.G, 1, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, Engine.G, Engine.G, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.CurrentUser, Engine.G, Engine.G, 0, Microsoft.Win32.RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, Engine.G, Engine.G, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -18,7 +18,7 @@ Public Class VistaLocalMachineToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Select Case Convert.ToInt32(RegistryHelper.a(Registry.LocalMachine, "System\CurrentControlSet\Services\cdrom", "AutoRun", 0))
+            Select Case Convert.ToInt32(RegistryHelper.GetValue(Registry.LocalMachine, "System\CurrentControlSet\Services\cdrom", "AutoRun", 0))
                 Case 2
                     Return False
                 Case 4
@@ -29,9 +29,9 @@ Public Class VistaLocalMachineToggle
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.LocalMachine, "System\CurrentControlSet\Services\cdrom", "AutoRun", 4, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "System\CurrentControlSet\Services\cdrom", "AutoRun", 4, RegistryValueKind.DWord)
             Else
-                RegistryHelper.a(Registry.LocalMachine, "System\CurrentControlSet\Services\cdrom", "AutoRun", 2, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "System\CurrentControlSet\Services\cdrom", "AutoRun", 2, RegistryValueKind.DWord)
             End If
         End Set
 

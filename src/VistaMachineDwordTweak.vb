@@ -20,13 +20,13 @@ Public Class VistaMachineDwordTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadRegistryFlag(Registry.LocalMachine, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, "", "", 0, True)
         End Get
         Set(ByVal newValue As Boolean)
             If newValue Then
-                RegistryHelper.WriteRegistryValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.WriteRegistryValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

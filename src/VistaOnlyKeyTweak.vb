@@ -20,7 +20,7 @@ Public Class VistaOnlyKeyTweak
 
     Private Property Value() As Boolean Implements [Interfaces].IBooleanTweaker.Value
         Get
-            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(Module1.DecryptString("", 13))
+            Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey(Module1.DecryptString("", 13))
             Try
                 Dim raw As Object
                 raw = key.GetValue(Module1.DecryptString("", 13))
@@ -33,7 +33,7 @@ Public Class VistaOnlyKeyTweak
             End Try
         End Get
         Set(ByVal value As Boolean)
-            Dim rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(Module1.DecryptString("", 19))
+            Dim rk As RegistryKey = Registry.LocalMachine.CreateSubKey(Module1.DecryptString("", 19))
             Try
                 rk.SetValue(Module1.DecryptString("", 19), Convert.ToInt32(value).ToString())
             Finally

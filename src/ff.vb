@@ -18,14 +18,14 @@ Public Class CurrentUserDwordToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.CurrentUser, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
                 Return
             End If
-            RegistryHelper.a(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
         End Set
     End Property
 
@@ -48,16 +48,16 @@ Public Class UserAndMachineDwordToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.a(Registry.CurrentUser, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
-                RegistryHelper.b(Registry.LocalMachine, "", "")
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.DeleteValue(Registry.LocalMachine, "", "")
                 Return
             End If
-            RegistryHelper.a(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
-            RegistryHelper.a(Registry.LocalMachine, "", "", "", RegistryValueKind.ExpandString)
+            RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Registry.LocalMachine, "", "", "", RegistryValueKind.ExpandString)
         End Set
     End Property
 
@@ -133,7 +133,7 @@ Public Class MachineDwordToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Dim startValue As Integer = Convert.ToInt32(RegistryHelper.a(Registry.LocalMachine, "", "", 0))
+            Dim startValue As Integer = Convert.ToInt32(RegistryHelper.GetValue(Registry.LocalMachine, "", "", 0))
             If startValue = 4 Then
                 Return True
             ElseIf startValue = 2 Then
@@ -144,10 +144,10 @@ Public Class MachineDwordToggle
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.LocalMachine, "", "", 4, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 4, RegistryValueKind.DWord)
                 Return
             End If
-            RegistryHelper.a(Registry.LocalMachine, "", "", 2, RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Registry.LocalMachine, "", "", 2, RegistryValueKind.DWord)
         End Set
     End Property
 

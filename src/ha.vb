@@ -21,10 +21,10 @@ Public Class ExternalCommandTweak
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.b("")
+                RegistryHelper.RunCommand("")
                 Return
             End If
-            RegistryHelper.b("")
+            RegistryHelper.RunCommand("")
         End Set
     End Property
 
@@ -47,8 +47,8 @@ Public Class CombinedRegistryToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Dim userEnabled As Boolean = RegistryHelper.a(Registry.CurrentUser, "", "", 0, True)
-            Dim machineEnabled As Boolean = RegistryHelper.a(Registry.LocalMachine, "", "", 0, True)
+            Dim userEnabled As Boolean = RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
+            Dim machineEnabled As Boolean = RegistryHelper.ReadFlag(Registry.LocalMachine, "", "", 0, True)
             If userEnabled AndAlso machineEnabled Then
                 Return True
             End If
@@ -56,12 +56,12 @@ Public Class CombinedRegistryToggle
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.a(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
-                RegistryHelper.a(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.LocalMachine, "", "", 1, RegistryValueKind.DWord)
                 Return
             End If
-            RegistryHelper.a(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
-            RegistryHelper.a(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+            RegistryHelper.SetValue(Registry.LocalMachine, "", "", 0, RegistryValueKind.DWord)
         End Set
     End Property
 

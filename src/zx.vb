@@ -210,7 +210,7 @@ Public Class UserDwordTweak
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.CompareValue(Registry.CurrentUser, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
@@ -242,7 +242,7 @@ Public Class MachineDwordTweak
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.CompareValue(Registry.LocalMachine, "", "", 0, True)
+            Return RegistryHelper.ReadFlag(Registry.LocalMachine, "", "", 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
