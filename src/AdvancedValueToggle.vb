@@ -18,12 +18,12 @@ Public Class AdvancedValueToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            RegistryTweakBase.ca = Registry.CurrentUser
-            Return RegistryTweakBase.c.a(a(149), a(82))
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read(a(149), a(82))
         End Get
         Set(ByVal value As Boolean)
-            RegistryTweakBase.ca = Registry.CurrentUser
-            RegistryTweakBase.c.a(a(149), a(82), value)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write(a(149), a(82), value)
         End Set
     End Property
 

@@ -18,12 +18,12 @@ Public Class CurrentUserBoolToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            RegistryTweakBase.ca = Registry.CurrentUser
-            Return RegistryTweakBase.c.a("DisableThumbnailCache", "")
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read("DisableThumbnailCache", "")
         End Get
         Set(ByVal turnOn As Boolean)
-            RegistryTweakBase.ca = Registry.CurrentUser
-            RegistryTweakBase.c.a("DisableThumbnailCache", "", turnOn)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write("DisableThumbnailCache", "", turnOn)
         End Set
     End Property
 End Class

@@ -20,12 +20,12 @@ Public Class CurrentUserDwordTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            RegistryTweakBase.RootKey = Registry.CurrentUser
-            Return RegistryTweakBase.Current.ReadFlag("", "")
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read("", "")
         End Get
         Set(ByVal newValue As Boolean)
-            RegistryTweakBase.RootKey = Registry.CurrentUser
-            RegistryTweakBase.Current.WriteFlag("", "", newValue)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write("", "", newValue)
         End Set
     End Property
 #End Region

@@ -19,13 +19,13 @@ Public Class CurrentUserFlagTweaker
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
             Dim stringKey As Integer = 14
-            RegistryTweakBase.ca = Microsoft.Win32.Registry.CurrentUser
-            Return RegistryTweakBase.c.a(Module1.a("", stringKey), Module1.a("", stringKey))
+            RegistryTweakBase.Hive = Microsoft.Win32.Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read(Module1.a("", stringKey), Module1.a("", stringKey))
         End Get
         Set(ByVal Val As Boolean)
             Dim stringKey As Integer = 0
-            RegistryTweakBase.ca = Microsoft.Win32.Registry.CurrentUser
-            RegistryTweakBase.c.a(Module1.a("", stringKey), Module1.a("", stringKey), Val)
+            RegistryTweakBase.Hive = Microsoft.Win32.Registry.CurrentUser
+            RegistryTweakBase.Flags.Write(Module1.a("", stringKey), Module1.a("", stringKey), Val)
         End Set
     End Property
 #End Region

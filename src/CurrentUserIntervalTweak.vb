@@ -28,7 +28,7 @@ Public Class CurrentUserIntervalTweak
             Dim v as String = Nothing
 
             RegistryTweakBase.Hive = Registry.CurrentUser
-            v = RegistryTweakBase.Instance.ReadValue(LONGSHUTDOWN_KEY, LONGSHUTDOWN_VAL)
+            v = RegistryTweakBase.Strings.ReadValue(LONGSHUTDOWN_KEY, LONGSHUTDOWN_VAL)
 
             If v = "" Then Return MIN_VAL + 4000
 
@@ -36,7 +36,7 @@ Public Class CurrentUserIntervalTweak
         End Get
         Set(ByVal value As Integer)
             RegistryTweakBase.Hive = Registry.CurrentUser
-            RegistryTweakBase.Instance.WriteValue(LONGSHUTDOWN_KEY, LONGSHUTDOWN_VAL, value.ToString)
+            RegistryTweakBase.Strings.Write(LONGSHUTDOWN_KEY, LONGSHUTDOWN_VAL, value.ToString)
         End Set
     End Property
 

@@ -18,11 +18,11 @@ Public Class CurrentUserTweak
 
     Private Property Value() As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            RegistryTweakBase.RootKey = Registry.CurrentUser
+            RegistryTweakBase.Hive = Registry.CurrentUser
             Return RegistryTweakBase.Flags.Read(Module1.DecryptString("", 16), Module1.DecryptString("", 16), Module1.DecryptString("", 16))
         End Get
         Set(ByVal value As Boolean)
-            RegistryTweakBase.RootKey = Registry.CurrentUser
+            RegistryTweakBase.Hive = Registry.CurrentUser
             RegistryTweakBase.Flags.Write(Module1.DecryptString("", 1), Module1.DecryptString("", 1), Module1.DecryptString("", 1), value)
         End Set
     End Property

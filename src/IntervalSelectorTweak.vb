@@ -16,7 +16,7 @@ Public Class IntervalSelectorTweak
 
     Private Property Value() As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
-            RegistryTweakBase.RootKey = Microsoft.Win32.Registry.CurrentUser
+            RegistryTweakBase.Hive = Microsoft.Win32.Registry.CurrentUser
             Dim stored As String = RegistryTweakBase.Strings.Read(Module1.DecryptString("", 15), Module1.DecryptString("", 15))
 
             If String.Equals(stored, String.Empty) Then
@@ -27,7 +27,7 @@ Public Class IntervalSelectorTweak
             Return Convert.ToInt32(stored)
         End Get
         Set(ByVal value As Integer)
-            RegistryTweakBase.RootKey = Microsoft.Win32.Registry.CurrentUser
+            RegistryTweakBase.Hive = Microsoft.Win32.Registry.CurrentUser
             RegistryTweakBase.Strings.Write(Module1.DecryptString("", 11), Module1.DecryptString("", 11), value.ToString())
         End Set
     End Property

@@ -21,11 +21,11 @@ Public Class LocalMachineFlagTweak4 : Inherits RegistryTweakBase : Implements IB
     Private Property IBooleanTweaker_Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
             Hive = Registry.LocalMachine
-            Return Flags.GetFlag("", "")
+            Return Flags.Read("", "")
         End Get
         Set(value As Boolean)
             Hive = Registry.LocalMachine
-            Flags.SetFlag("", "", value)
+            Flags.Write("", "", value)
         End Set
     End Property
 

@@ -28,11 +28,11 @@ Public Class LocalMachineIntervalTweak
     Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
             RegistryTweakBase.Hive = Registry.LocalMachine
-            Return Convert.ToInt32(RegistryTweakBase.Instance.ReadValue(BOOT_VERBOSE_KEY, BOOT_VERBOSE_STATUSMESSAGES))
+            Return Convert.ToInt32(RegistryTweakBase.Strings.ReadValue(BOOT_VERBOSE_KEY, BOOT_VERBOSE_STATUSMESSAGES))
         End Get
         Set(ByVal value As Integer)
             RegistryTweakBase.Hive = Registry.LocalMachine
-            RegistryTweakBase.Instance.WriteValue(BOOT_VERBOSE_KEY, BOOT_VERBOSE_STATUSMESSAGES, value.ToString)
+            RegistryTweakBase.Strings.Write(BOOT_VERBOSE_KEY, BOOT_VERBOSE_STATUSMESSAGES, value.ToString)
         End Set
     End Property
 

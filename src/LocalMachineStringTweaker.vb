@@ -20,13 +20,13 @@ Public Class LocalMachineStringTweaker
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
             Dim stringKey As Integer = 3
-            RegistryTweakBase.ca = Microsoft.Win32.Registry.LocalMachine
-            Return RegistryTweakBase.b.a(Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey))
+            RegistryTweakBase.Hive = Microsoft.Win32.Registry.LocalMachine
+            Return RegistryTweakBase.Flags.Read(Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey))
         End Get
         Set(ByVal Val As Boolean)
             Dim stringKey As Integer = 4
-            RegistryTweakBase.ca = Microsoft.Win32.Registry.LocalMachine
-            RegistryTweakBase.b.a(Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey), Val)
+            RegistryTweakBase.Hive = Microsoft.Win32.Registry.LocalMachine
+            RegistryTweakBase.Flags.Write(Module1.a("", stringKey), Module1.a("", stringKey), Module1.a("", stringKey), Val)
         End Set
     End Property
 #End Region

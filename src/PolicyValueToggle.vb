@@ -18,12 +18,12 @@ Public Class PolicyValueToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            RegistryTweakBase.ca = Registry.CurrentUser
-            Return RegistryTweakBase.c.a(a(46), a(69))
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read(a(46), a(69))
         End Get
         Set(ByVal value As Boolean)
-            RegistryTweakBase.ca = Registry.CurrentUser
-            RegistryTweakBase.c.a(a(46), a(69), value)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write(a(46), a(69), value)
         End Set
     End Property
 

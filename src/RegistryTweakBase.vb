@@ -8,100 +8,43 @@ Public Class RegistryTweakBase
     ''' <summary>The root key that the accessors work on.</summary>
     Public Shared Property Hive As RegistryKey
 
-    Public Shared Property RootKey As RegistryKey
-        Get
-            Return Hive
-        End Get
-        Set(ByVal value As RegistryKey)
-            Hive = value
-        End Set
-    End Property
-
-    Public Shared Property ca As RegistryKey
-        Get
-            Return Hive
-        End Get
-        Set(ByVal value As RegistryKey)
-            Hive = value
-        End Set
-    End Property
-
     Public Shared ReadOnly Flags As New FlagAccessor()
-    Public Shared ReadOnly c As FlagAccessor = Flags
-    Public Shared ReadOnly Current As FlagAccessor = Flags
-    Public Shared ReadOnly DwordFlag As FlagAccessor = Flags
-    Public Shared ReadOnly b As FlagAccessor = Flags
-    Public Shared ReadOnly ValueFlag As FlagAccessor = Flags
 
     Public Shared ReadOnly Strings As New ValueAccessor()
-    Public Shared ReadOnly Instance As ValueAccessor = Strings
-    Public Shared ReadOnly d As ValueAccessor = Strings
 
     ''' <summary>Flags under Hive: a DWORD that is 1 or 0, or a value whose text is the "on" text.</summary>
     Public Class FlagAccessor
 
         ''' <summary>A DWORD flag, on when nonzero (when zero where inverted); a missing value reads off.</summary>
-        Public Function a(ByVal inverted As Boolean, ByVal key As String, ByVal name As String) As Boolean
+        Public Function Read(ByVal inverted As Boolean, ByVal key As String, ByVal name As String) As Boolean
             Return RegistryHelper.ReadFlag(Hive, key, name, If(inverted, 1, 0), Not inverted)
         End Function
 
-        Public Sub a(ByVal inverted As Boolean, ByVal key As String, ByVal name As String, ByVal [on] As Boolean)
+        Public Sub Write(ByVal inverted As Boolean, ByVal key As String, ByVal name As String, ByVal [on] As Boolean)
             RegistryHelper.SetValue(Hive, key, name, If([on] Xor inverted, 1, 0), RegistryValueKind.DWord)
         End Sub
 
-        Public Function a(ByVal key As String, ByVal name As String) As Boolean
-            Return a(False, key, name)
-        End Function
-
-        Public Sub a(ByVal key As String, ByVal name As String, ByVal [on] As Boolean)
-            a(False, key, name, [on])
-        End Sub
-
-        Public Function ReadFlag(ByVal key As String, ByVal name As String) As Boolean
-            Return a(False, key, name)
-        End Function
-
-        Public Sub WriteFlag(ByVal key As String, ByVal name As String, ByVal [on] As Boolean)
-            a(False, key, name, [on])
-        End Sub
-
         Public Function Read(ByVal key As String, ByVal name As String) As Boolean
-            Return a(False, key, name)
+            Return Read(False, key, name)
         End Function
 
         Public Sub Write(ByVal key As String, ByVal name As String, ByVal [on] As Boolean)
-            a(False, key, name, [on])
-        End Sub
-
-        Public Function GetFlag(ByVal key As String, ByVal name As String) As Boolean
-            Return a(False, key, name)
-        End Function
-
-        Public Sub SetFlag(ByVal key As String, ByVal name As String, ByVal [on] As Boolean)
-            a(False, key, name, [on])
+            Write(False, key, name, [on])
         End Sub
 
         ''' <summary>On when the value's text equals onText.</summary>
-        Public Function a(ByVal key As String, ByVal name As String, ByVal onText As String) As Boolean
+        Public Function Read(ByVal key As String, ByVal name As String, ByVal onText As String) As Boolean
             Dim value As Object = RegistryHelper.GetValue(Hive, key, name, Nothing)
             Return value IsNot Nothing AndAlso Convert.ToString(value) = onText
         End Function
 
         ''' <summary>Writes onText when on, deletes the value when off.</summary>
-        Public Sub a(ByVal key As String, ByVal name As String, ByVal onText As String, ByVal [on] As Boolean)
+        Public Sub Write(ByVal key As String, ByVal name As String, ByVal onText As String, ByVal [on] As Boolean)
             If [on] Then
                 RegistryHelper.SetValue(Hive, key, name, onText, RegistryValueKind.String)
             Else
                 RegistryHelper.DeleteValue(Hive, key, name)
             End If
-        End Sub
-
-        Public Function Read(ByVal key As String, ByVal name As String, ByVal onText As String) As Boolean
-            Return a(key, name, onText)
-        End Function
-
-        Public Sub Write(ByVal key As String, ByVal name As String, ByVal onText As String, ByVal [on] As Boolean)
-            a(key, name, onText, [on])
         End Sub
 
     End Class
@@ -114,10 +57,6 @@ Public Class RegistryTweakBase
             Return RegistryHelper.GetValue(Hive, key, name, Nothing)
         End Function
 
-        Public Function a(ByVal key As String, ByVal name As String) As Object
-            Return ReadValue(key, name)
-        End Function
-
         ''' <summary>The value's text, or String.Empty where it is missing.</summary>
         Public Function Read(ByVal key As String, ByVal name As String) As String
             Return Convert.ToString(ReadValue(key, name))
@@ -127,11 +66,7 @@ Public Class RegistryTweakBase
             RegistryHelper.SetValue(Hive, key, name, text, RegistryValueKind.String)
         End Sub
 
-        Public Sub WriteValue(ByVal key As String, ByVal name As String, ByVal text As String)
-            Write(key, name, text)
-        End Sub
-
-        Public Sub a(ByVal key As String, ByVal name As String, ByVal value As Integer)
+        Public Sub WriteDword(ByVal key As String, ByVal name As String, ByVal value As Integer)
             RegistryHelper.SetValue(Hive, key, name, value, RegistryValueKind.DWord)
         End Sub
 

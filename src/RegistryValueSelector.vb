@@ -38,13 +38,13 @@ Public Class RegistryValueSelector
 
         Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
             Get
-                RegistryTweakBase.ca = Registry.LocalMachine
-                Return Convert.ToInt32(RegistryTweakBase.d.a("NoDriveTypeAutoRun", "")) = _value
+                RegistryTweakBase.Hive = Registry.LocalMachine
+                Return Convert.ToInt32(RegistryTweakBase.Strings.ReadValue("NoDriveTypeAutoRun", "")) = _value
             End Get
             Set(ByVal turnOn As Boolean)
                 If turnOn Then
-                    RegistryTweakBase.ca = Registry.LocalMachine
-                    RegistryTweakBase.d.a("NoDriveTypeAutoRun", "", _value)
+                    RegistryTweakBase.Hive = Registry.LocalMachine
+                    RegistryTweakBase.Strings.WriteDword("NoDriveTypeAutoRun", "", _value)
                 End If
             End Set
         End Property

@@ -19,12 +19,12 @@ Public Class RootedValueToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            RegistryTweakBase.ca = Registry.CurrentUser
-            Return RegistryTweakBase.c.a(True, a(100), a(69))
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read(True, a(100), a(69))
         End Get
         Set(ByVal value As Boolean)
-            RegistryTweakBase.ca = Registry.CurrentUser
-            RegistryTweakBase.c.a(True, a(100), a(69), value)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write(True, a(100), a(69), value)
         End Set
     End Property
 

@@ -18,12 +18,12 @@ Public Class SecondaryValueToggle
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            RegistryTweakBase.ca = Registry.CurrentUser
-            Return RegistryTweakBase.c.a(a(194), a(244))
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read(a(194), a(244))
         End Get
         Set(ByVal value As Boolean)
-            RegistryTweakBase.ca = Registry.CurrentUser
-            RegistryTweakBase.c.a(a(194), a(244), value)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write(a(194), a(244), value)
         End Set
     End Property
 

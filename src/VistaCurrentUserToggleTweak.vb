@@ -22,12 +22,12 @@ Public Class VistaCurrentUserToggleTweak
 
     Private Property Value() As Boolean Implements IBooleanTweaker.Value
         Get
-            RegistryTweakBase.RootKey = Registry.CurrentUser
-            Return RegistryTweakBase.Current.ReadFlag("", "")
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            Return RegistryTweakBase.Flags.Read("", "")
         End Get
         Set(ByVal newValue As Boolean)
-            RegistryTweakBase.RootKey = Registry.CurrentUser
-            RegistryTweakBase.Current.WriteFlag("", "", newValue)
+            RegistryTweakBase.Hive = Registry.CurrentUser
+            RegistryTweakBase.Flags.Write("", "", newValue)
         End Set
     End Property
 

@@ -24,11 +24,11 @@ Public Class VistaUserFlagTweak : Inherits RegistryTweakBase : Implements IBoole
     Private Property IBooleanTweaker_Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
             Hive = Registry.CurrentUser
-            Return Flags.GetFlag(REG_ExplorerAdvancedPath, "HideFileExt")
+            Return Flags.Read(REG_ExplorerAdvancedPath, "HideFileExt")
         End Get
         Set(value As Boolean)
             Hive = Registry.CurrentUser
-            Flags.SetFlag(REG_ExplorerAdvancedPath, "HideFileExt", value)
+            Flags.Write(REG_ExplorerAdvancedPath, "HideFileExt", value)
         End Set
     End Property
 

@@ -25,72 +25,72 @@ Partial Public Class RegistryTweakSelector
 
     Public Shared Function IsCurrentUserFlagOne() As Boolean
         Hive = Registry.CurrentUser
-        Return DwordFlag.Read("", "")
+        Return Flags.Read("", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagOne(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        DwordFlag.Write("", "", enabled)
+        Flags.Write("", "", enabled)
     End Sub
 
     Public Shared Function IsCurrentUserFlagTwo() As Boolean
         Hive = Registry.CurrentUser
-        Return ValueFlag.Read("", "", "")
+        Return Flags.Read("", "", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagTwo(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        ValueFlag.Write("", "", "", enabled)
+        Flags.Write("", "", "", enabled)
     End Sub
 
     Public Shared Function IsCurrentUserFlagThree() As Boolean
         Hive = Registry.CurrentUser
-        Return ValueFlag.Read("", "", "")
+        Return Flags.Read("", "", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagThree(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        ValueFlag.Write("", "", "", enabled)
+        Flags.Write("", "", "", enabled)
     End Sub
 
     Public Shared Function IsCurrentUserFlagFour() As Boolean
         Hive = Registry.CurrentUser
-        Return DwordFlag.Read("", "")
+        Return Flags.Read("", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagFour(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        DwordFlag.Write("", "", enabled)
+        Flags.Write("", "", enabled)
     End Sub
 
     Public Shared Function IsCurrentUserFlagFive() As Boolean
         Hive = Registry.CurrentUser
-        Return DwordFlag.Read("", "")
+        Return Flags.Read("", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagFive(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        DwordFlag.Write("", "", enabled)
+        Flags.Write("", "", enabled)
     End Sub
 
     Public Shared Function IsCurrentUserFlagSix() As Boolean
         Hive = Registry.CurrentUser
-        Return ValueFlag.Read("", "", "")
+        Return Flags.Read("", "", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagSix(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        ValueFlag.Write("", "", "", enabled)
+        Flags.Write("", "", "", enabled)
     End Sub
 
     Public Shared Function IsCurrentUserFlagSeven() As Boolean
         Hive = Registry.CurrentUser
-        Return DwordFlag.Read("", "")
+        Return Flags.Read("", "")
     End Function
 
     Public Shared Sub SetCurrentUserFlagSeven(ByVal enabled As Boolean)
         Hive = Registry.CurrentUser
-        DwordFlag.Write("", "", enabled)
+        Flags.Write("", "", enabled)
     End Sub
 
     Public Shared Function IsLegacyFlagSet() As Boolean
