@@ -19,7 +19,7 @@ Public Module DesktopFileExporter
         Dim resourcePath As String = String.Format("", resourceName)
         Dim desktopPath As String = FileIO.SpecialDirectories.Desktop
         Dim currentAssembly As Assembly = Assembly.GetAssembly(GetType(DesktopFileExporter))
-        Using resourceStream As Stream = EmbeddedResourceLoader.a(currentAssembly, resourcePath)
+        Using resourceStream As Stream = EmbeddedResourceLoader.OpenResource(currentAssembly, resourcePath)
             Using fileStream As New FileStream(String.Format("", desktopPath, fileName), FileMode.Create)
                 Dim length As Long = resourceStream.Length
                 Dim buffer As Byte() = New Byte(CInt(length) - 1) {}

@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' </summary>
 Public Class EmbeddedResourceLoader
 
-    Public Shared Function a(ByVal assembly As Assembly, ByVal resourceName As String) As Stream
+    Public Shared Function OpenResource(ByVal assembly As Assembly, ByVal resourceName As String) As Stream
         Return assembly.GetManifestResourceStream(resourceName)
     End Function
 
