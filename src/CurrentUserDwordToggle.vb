@@ -1,0 +1,31 @@
+Imports Microsoft.Win32
+
+Public Class CurrentUserDwordToggle
+    Implements Interfaces.IBooleanTweaker
+
+    Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
+        Get
+            Return Localizator.SG.Tr("", 2368)
+        End Get
+    End Property
+
+    Private ReadOnly Property Description As String Implements Interfaces.IBooleanTweaker.Description
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
+        Get
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, "", "", 0, True)
+        End Get
+        Set(ByVal value As Boolean)
+            If value Then
+                RegistryHelper.SetValue(Registry.CurrentUser, "", "", 1, RegistryValueKind.DWord)
+                Return
+            End If
+            RegistryHelper.SetValue(Registry.CurrentUser, "", "", 0, RegistryValueKind.DWord)
+        End Set
+    End Property
+
+End Class
