@@ -19,8 +19,8 @@ Public Class ClassesRootAssociationToggle
         Get
             Return "regeditfile" = Convert.ToString(RegistryHelper.GetValue(Registry.ClassesRoot, ".reg", "", 0))
         End Get
-        Set(ByVal value1 As Boolean)
-            If value1 Then
+        Set(ByVal value As Boolean)
+            If value Then
                 RegistryHelper.SetValue(Registry.ClassesRoot, ".reg", "", "regeditfile", RegistryValueKind.String)
             Else
                 RegistryHelper.DeleteKey(Registry.ClassesRoot, ".reg")

@@ -19,8 +19,8 @@ Public Class CurrentUserFlagToggle
         Get
             Return RegistryHelper.ReadFlag(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 0, True)
         End Get
-        Set(ByVal value1 As Boolean)
-            If value1 Then
+        Set(ByVal value As Boolean)
+            If value Then
                 RegistryHelper.SetValue(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 1, RegistryValueKind.DWord)
             Else
                 RegistryHelper.SetValue(Registry.LocalMachine, "SYSTEM\CurrentControlSet\Control\CrashControl", "CrashDumpEnabled", 0, RegistryValueKind.DWord)

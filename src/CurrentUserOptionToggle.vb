@@ -19,8 +19,8 @@ Public Class CurrentUserOptionToggle
         Get
             Return String.Equals(Convert.ToString(RegistryHelper.GetValue(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No")), "Yes", StringComparison.OrdinalIgnoreCase)
         End Get
-        Set(ByVal value1 As Boolean)
-            If value1 Then
+        Set(ByVal value As Boolean)
+            If value Then
                 RegistryHelper.SetValue(Registry.CurrentUser, "Control Panel\Sound", "Beep", "Yes", RegistryValueKind.String)
             Else
                 RegistryHelper.SetValue(Registry.CurrentUser, "Control Panel\Sound", "Beep", "No", RegistryValueKind.String)

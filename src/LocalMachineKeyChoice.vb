@@ -48,8 +48,8 @@ Public Class LocalMachineKeyChoice
                     Return Convert.ToInt32(reg.GetValue("RestoreFolders")) = 0
                 End Using
             End Get
-            Set(ByVal value1 As Boolean)
-                If value1 Then
+            Set(ByVal value As Boolean)
+                If value Then
                     Using reg As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
                         reg.SetValue("RestoreFolders", 0)
                     End Using
@@ -79,8 +79,8 @@ Public Class LocalMachineKeyChoice
                     Return Convert.ToInt32(reg.GetValue("RestoreShellSize")) = 1
                 End Using
             End Get
-            Set(ByVal value1 As Boolean)
-                If value1 Then
+            Set(ByVal value As Boolean)
+                If value Then
                     Using reg As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
                         reg.SetValue("RestoreShellSize", 1)
                     End Using

@@ -30,10 +30,10 @@ Public Class RegistryValueSelector
 
         Private _description As String, _name As String, _value As Integer
 
-        Public Sub New(val As Integer, name1 As String, description1 As String)
-            _value = val
-            _name = name1
-            _description = description1
+        Public Sub New(value As Integer, name As String, description As String)
+            _value = value
+            _name = name
+            _description = description
         End Sub
 
         Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
