@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Public Class CurrentUserFlagTweak2
     Implements Interfaces.IBooleanTweaker
 
-    Private Const SCMOOTH_KEY As String = "Control Panel\Desktop"
+    Private Const DESKTOP_KEY As String = "Control Panel\Desktop"
     Private Const SMOOTH_SCROLL = "SmoothScroll"
 
     Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
@@ -21,13 +21,13 @@ Public Class CurrentUserFlagTweak2
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadFlag(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, DESKTOP_KEY, SMOOTH_SCROLL, 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.SetValue(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, DESKTOP_KEY, SMOOTH_SCROLL, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.SetValue(Registry.CurrentUser, SCMOOTH_KEY, SMOOTH_SCROLL, 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, DESKTOP_KEY, SMOOTH_SCROLL, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -6,10 +6,10 @@ Public Class CurrentUserFlagTweakC
 
     Private Const ON_CONTEXT_MENU_SHOW As String = "{EE059246-9AD2-4275-996D-C33FE7E4114F}"
 
-    Private Const EXCLUDED_APPROVED_KEY As String = _
+    Private Const APPROVED_KEY As String = _
      "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Approved"
 
-    Private Const WHO_APPROVED_REASONS_KEY As String = _
+    Private Const BLOCKED_KEY As String = _
      "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Extensions\Blocked"
 
     Private ReadOnly Property Name As String Implements Interfaces.IBooleanTweaker.Name
@@ -26,13 +26,13 @@ Public Class CurrentUserFlagTweakC
 
     Private Property Value As Boolean Implements Interfaces.IBooleanTweaker.Value
         Get
-            Return RegistryHelper.ReadFlag(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, True)
+            Return RegistryHelper.ReadFlag(Registry.CurrentUser, BLOCKED_KEY, ON_CONTEXT_MENU_SHOW, 0, True)
         End Get
         Set(ByVal value As Boolean)
             If value Then
-                RegistryHelper.SetValue(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 1, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, BLOCKED_KEY, ON_CONTEXT_MENU_SHOW, 1, RegistryValueKind.DWord)
             Else
-                RegistryHelper.SetValue(Registry.CurrentUser, WHO_APPROVED_REASONS_KEY, ON_CONTEXT_MENU_SHOW, 0, RegistryValueKind.DWord)
+                RegistryHelper.SetValue(Registry.CurrentUser, BLOCKED_KEY, ON_CONTEXT_MENU_SHOW, 0, RegistryValueKind.DWord)
             End If
         End Set
     End Property

@@ -8,7 +8,7 @@ Public Class CurrentUserIntervalSelecter
     Private Const STEP_VAL =  2000
 
     Private Const HUNG_APP_TIMEOUT  = "HungAppTimeout"
-    Private Const EXPLORER_VISUAL_STYLES_KEY As String = "Control Panel\Desktop"
+    Private Const DESKTOP_KEY As String = "Control Panel\Desktop"
 
     Private ReadOnly Property Name As String Implements Interfaces.IIntervalSelecter.Name
         Get
@@ -24,12 +24,12 @@ Public Class CurrentUserIntervalSelecter
 
     Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
-            Dim v As Object = RegistryHelper.GetValue(Registry.CurrentUser, EXPLORER_VISUAL_STYLES_KEY, HUNG_APP_TIMEOUT, MIN_VAL + 3000)
+            Dim v As Object = RegistryHelper.GetValue(Registry.CurrentUser, DESKTOP_KEY, HUNG_APP_TIMEOUT, MIN_VAL + 3000)
 
             Return Convert.ToInt32(v)
         End Get
         Set(ByVal value As Integer)
-            RegistryHelper.SetValue(Registry.CurrentUser, EXPLORER_VISUAL_STYLES_KEY, HUNG_APP_TIMEOUT, value, RegistryValueKind.String)
+            RegistryHelper.SetValue(Registry.CurrentUser, DESKTOP_KEY, HUNG_APP_TIMEOUT, value, RegistryValueKind.String)
         End Set
     End Property
 

@@ -24,21 +24,21 @@ Public Class RegistryBackupLauncher
 
     Public Sub Launch() Implements IProgramsLauncher.Launch
         Dim i As Integer = 0
-        Dim cnt As String = _dirName & Date.Now.Year & "." & Date.Now.Month & "." & Date.Now.Day & "." & i & "." & _bakName
+        Dim backupPath As String = _dirName & Date.Now.Year & "." & Date.Now.Month & "." & Date.Now.Day & "." & i & "." & _bakName
 
-        While File.Exists(cnt)
+        While File.Exists(backupPath)
             i += 1
-            cnt = _dirName & Date.Now.Year & "." & Date.Now.Month & "." & Date.Now.Day & "." & i & "." & _bakName
+            backupPath = _dirName & Date.Now.Year & "." & Date.Now.Month & "." & Date.Now.Day & "." & i & "." & _bakName
         End While
-        Shell("regedit.exe /e """ & cnt & """", AppWinStyle.NormalFocus, True)
+        Shell("regedit.exe /e """ & backupPath & """", AppWinStyle.NormalFocus, True)
         System.Threading.Thread.Sleep(1000)
-        Dim fi As New FileInfo(cnt)
+        Dim fi As New FileInfo(backupPath)
         If Not fi.Exists OrElse fi.Length \ 1024 \ 1024 <= 20 Then
             Throw New Exception(
                 Localizator.SG.Tr("", 2244, New Object() {})
                 )
         End If
-        Process.Start("explorer.exe", "/select,""" & cnt & """")
+        Process.Start("explorer.exe", "/select,""" & backupPath & """")
         ActivityLog.SavePreferencesValue(Of DateTime)(BackupValueName, DateTime.Now)
     End Sub
 
