@@ -24,9 +24,7 @@ Public Class CurrentUserIntervalSelecter
 
     Private Property Value As Integer Implements Interfaces.IIntervalSelecter.Value
         Get
-            Dim v As Object = RegistryHelper.GetValue(Registry.CurrentUser, DESKTOP_KEY, HUNG_APP_TIMEOUT, MIN_VAL + 3000)
-
-            Return Convert.ToInt32(v)
+            Return Convert.ToInt32(RegistryHelper.GetValue(Registry.CurrentUser, DESKTOP_KEY, HUNG_APP_TIMEOUT, MIN_VAL + 3000))
         End Get
         Set(ByVal value As Integer)
             RegistryHelper.SetValue(Registry.CurrentUser, DESKTOP_KEY, HUNG_APP_TIMEOUT, value, RegistryValueKind.String)

@@ -96,7 +96,7 @@ Public Module IconExtractor
             ' Создаём образец структуры
             Dim fi As New ShellFileInfo(True)
             ' Получаем размер этой структуры
-            Dim cbFileInfo As Integer = Runtime.InteropServices.Marshal.SizeOf(fi)
+            Dim cbFileInfo As Integer = Marshal.SizeOf(fi)
             ' Устанавливаем нужные флаги
             Dim uFlags As ShellIconFlags = ShellIconFlags.WithIcon Or ShellIconFlags.UseFileAttributes
             uFlags = CType(uFlags + type, ShellIconFlags)

@@ -56,7 +56,6 @@ Public Class ProgramIcon
 	Public Shared Function GetSystemIcons() As IProgramsLauncherIcon()
 		Dim systemFolder As String = Environment.SystemDirectory
 		Dim windowsFolder As String = Directory.GetParent(Environment.GetFolderPath(Environment.SpecialFolder.System)).ToString
-		Dim programFilesFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles).ToString
 
 		Dim list As New List(Of IProgramsLauncherIcon)(New IProgramsLauncherIcon() { _
 			CreateIcon(systemFolder + "", SG.Tr("", 2429), "", SG.Tr("", 2430), False), _
@@ -124,7 +123,7 @@ Public Class ProgramIcon
 
 	Public Shared Function GetAccessoryIcons() As IProgramsLauncherIcon()
 		Dim systemFolder As String = Environment.SystemDirectory
-		Dim programFilesFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles).ToString
+		Dim programFilesFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
 		Dim list As New List(Of IProgramsLauncherIcon)(New IProgramsLauncherIcon() {CreateIcon(programFilesFolder + "", SG.Tr("", 2493), "", SG.Tr("", 2494), False), _
 		 CreateIcon(systemFolder + "", SG.Tr("", 2495), "", SG.Tr("", 2496), False), _
 		 CreateIcon(systemFolder + "", SG.Tr("", 2497), "", SG.Tr("", 2498), False), _
@@ -148,7 +147,7 @@ Public Class ProgramIcon
 	Public Shared Function GetControlPanelIcons() As IProgramsLauncherIcon()
 
 		Dim systemFolder As String = Environment.SystemDirectory
-		Dim programFilesFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles).ToString
+		Dim programFilesFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
 
 		Dim list As New List(Of IProgramsLauncherIcon)(New IProgramsLauncherIcon() {
 			CreateIcon(systemFolder + "", SG.Tr("", 2509), "", SG.Tr("", 2510), False),

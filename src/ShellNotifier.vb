@@ -6,7 +6,7 @@ Friend Class ShellNotifier
     End Sub
 
     Public Shared Sub RefreshShellAssociations()
-        SHChangeNotify(&H8000000UI, 0, IntPtr.Zero, IntPtr.Zero)
+        SHChangeNotify(ShellChangeEvent.AssociationChanged, ShellFolderFlags.None, IntPtr.Zero, IntPtr.Zero)
     End Sub
 
     Public Enum ShellFolderFlags As UInt32
